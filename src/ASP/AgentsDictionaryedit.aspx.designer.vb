@@ -1,0 +1,5 @@
+Namespace ASP
+Partial Public Class AgentsDictionaryedit
+
+End Class
+End Namespace

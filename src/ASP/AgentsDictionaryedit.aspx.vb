@@ -1,0 +1,6 @@
+Namespace ASP
+Partial Class AgentsDictionaryedit
+    Inherits Global.AgentsDictionaryedit
+
+End Class
+End Namespace
