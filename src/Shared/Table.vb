@@ -22,6 +22,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public AllowAddDeleteRow As Boolean = True
         Public CurrentAction As String = ""
         Public EventCancelled As Boolean = False
+        Public CancelMessage As String = "" ' why a Row_Inserting (etc.) event cancelled
         Public SendEmail As Boolean = False
         Public CurrentFilter As String = ""
         Public RowType As Integer
@@ -230,6 +231,13 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
                 Return s
             End Get
         End Property
+
+        ' Tool tips of the inputs: each field's title, where it has one
+        Public Sub SetupFieldTitles()
+            For Each fld As cField In Fields.Values
+                If ew_NotEmpty(fld.FldTitle) Then fld.EditAttrs("title") = fld.FldTitle
+            Next
+        End Sub
 
         Public Sub ResetAttrs()
             CssClass = ""
