@@ -836,6 +836,11 @@ Partial Public Class BookingClientsContactsadd
 
                 ' BookingID
                 BookingClientsContacts.BookingID.EditCustomAttributes = ""
+                alwrk = Conn.GetRows("SELECT [BookingID], [BookingCode] AS [DispFld] FROM [dbo].[Booking] ORDER BY [BookingCode] Asc")
+                alwrk.Insert(0, New System.Collections.Specialized.OrderedDictionary)
+                CType(alwrk(0), System.Collections.Specialized.OrderedDictionary).Add("0", "")
+                CType(alwrk(0), System.Collections.Specialized.OrderedDictionary).Add("1", Language.Phrase("PleaseSelect"))
+                BookingClientsContacts.BookingID.EditValue = alwrk
 
                 ' ApplicationID
                 BookingClientsContacts.ApplicationID.EditCustomAttributes = ""
