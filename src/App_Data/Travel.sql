@@ -171,6 +171,7 @@ INSERT INTO [dbo].[UserLevelPermissions] ([UserLevelID], [TableName], [Permissio
 INSERT INTO [dbo].[UserLevelPermissions] ([UserLevelID], [TableName], [Permission]) VALUES (1, 'Language', 40);
 INSERT INTO [dbo].[UserLevelPermissions] ([UserLevelID], [TableName], [Permission]) VALUES (1, 'Users', 40);
 INSERT INTO [dbo].[UserLevelPermissions] ([UserLevelID], [TableName], [Permission]) VALUES (1, 'LogUsers', 40);
+INSERT INTO [dbo].[UserLevelPermissions] ([UserLevelID], [TableName], [Permission]) VALUES (1, 'Cus_View_Users', 40);
 
 -- Passwords are plain text.
 INSERT INTO [dbo].[Users] ([UserID], [Username], [Password], [FullName], [JobTitle], [Mobile], [UserLevelID]) VALUES (1, 'admin', 'admin', 'Site Administrator', 'System Administrator', '+971 50 100 0001', -1);
