@@ -1,11 +1,22 @@
-<%@ Page ClassName="LogUserslist" Inherits="LogUserslist" CodeFile="LogUserslist.aspx.vb" Language="vb" AutoEventWireup="false"
+<%@ Page ClassName="LogUserslist" Inherits="LogUserslist" CodeBehind="LogUserslist.aspx.vb" Language="vb" AutoEventWireup="false"
     MasterPageFile="masterpage.master" CodePage="65001" %>
 
 <asp:Content ID="cont1" ContentPlaceHolderID="Content" Runat="Server">
 <%
 If ew_Empty(LogUsers.Export) Then
 %>
+<script type="text/javascript">
+<!--
+var LogUsers_list = new ew_Page("LogUsers_list");
+
+// page properties
+LogUsers_list.PageID = "list"; // page ID
+LogUsers_list.FormID = "fLogUserslist"; // form ID
+
+// use JavaScript validation or not
 LogUsers_list.ValidateRequired = true; // uses JavaScript validation
+//-->
+</script>
 <% End If %>
 <%If Not ew_Empty(LogUsers.Export) AndAlso LogUsers.Export = "print" Then%><%End If%>
 <%
