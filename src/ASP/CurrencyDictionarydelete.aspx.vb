@@ -60,7 +60,7 @@ Public Class CurrencyDictionarydelete
 #Region " Render content "
 
     Private Sub RenderContent(ByVal writer As HtmlTextWriter, ByVal parameterContainer As Control)
-        writer.Write(vbCrLf & "CurrencyDictionary_delete.ValidateRequired = true; // uses JavaScript validation" & vbCrLf)
+        writer.Write(vbCrLf & "<script type=""text/javascript"">" & vbCrLf & "<!--" & vbCrLf & "var CurrencyDictionary_delete = new ew_Form(""CurrencyDictionary_delete"");" & vbCrLf & "CurrencyDictionary_delete.ValidateRequired = true; // uses JavaScript validation" & vbCrLf & "//-->" & vbCrLf & "</script>" & vbCrLf)
         CurrencyDictionary_delete.Recordset = CurrencyDictionary_delete.LoadRecordset()
         ' When no rows match, the page hands off to the list page instead of showing an empty
         ' confirmation. The recordset is released first because the normal path never reaches its

@@ -155,6 +155,18 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             End Get
         End Property
 
+        ' Filter of the records of a list of keys (a table of one key field): a parameter a key
+        Public Function KeyListFilter(ByVal keys As ICollection) As String
+            Dim name As String = KeyFields(0)
+            Dim parts As New List(Of String)
+            For Each key As Object In keys
+                Dim param As String = name & "_" & parts.Count
+                Params(param) = key
+                parts.Add(CType(Fields(name), cField).FldExpression & " = @" & param)
+            Next
+            Return String.Join(" OR ", parts)
+        End Function
+
         Private Function BuildSql(ByVal sWhere As String, ByVal sOrderBy As String) As String
             Dim sSql As String = SqlSelect
             Dim sFilter As String = SqlWhere
