@@ -1,7 +1,7 @@
 <%@ Page Language="vb" AutoEventWireup="false" 
-CodeFile="Companydelete.aspx.vb" Inherits="Companydelete" 
+CodeBehind="Companydelete.aspx.vb" Inherits="Companydelete" 
 MasterPageFile="masterpage.master" Codepage="65001" Culture="auto" UICulture="auto" %>
-<asp:content id="Content" contentplaceholderid="MainContent" runat="Server">
+<asp:content id="Content" contentplaceholderid="Content" runat="Server">
 <script type="text/javascript">
 <!--
 var Company_delete = new ew_Form("Company_delete");

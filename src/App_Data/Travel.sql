@@ -190,6 +190,7 @@ INSERT INTO [dbo].[Company] ([CompanyID], [Name_Unused], [CompanyCode], [Country
 INSERT INTO [dbo].[Company] ([CompanyID], [Name_Unused], [CompanyCode], [CountryID], [CityID], [HotLine], [Phone]) VALUES (2, 'Nile Tours', 'NT02', 2, 2, '19555', '+20 2 555 0202');
 INSERT INTO [dbo].[Company] ([CompanyID], [Name_Unused], [CompanyCode], [CountryID], [CityID], [HotLine], [Phone]) VALUES (3, 'Atlas Voyages', 'AV03', 3, 3, '080 100 200', '+212 5 555 0303');
 INSERT INTO [dbo].[Company] ([CompanyID], [Name_Unused], [CompanyCode], [CountryID], [CityID], [HotLine], [Phone]) VALUES (4, 'Cedar Holidays', 'CH04', 4, 4, '1515', '+961 1 555 0404');
+INSERT INTO [dbo].[Company] ([CompanyID], [Name_Unused], [CompanyCode], [CountryID], [CityID], [HotLine], [Phone]) VALUES (5, 'Oasis Escapes', 'OE05', 1, 5, '800 6274', '+971 2 555 0505');
 
 -- 45 currencies; CurrencyID order is unrelated to ISO_Name order.
 INSERT INTO [dbo].[Currency] ([CurrencyID], [Name_Unused], [ISO_Name], [Symbol], [Show], [UserID_Add], [Date_Add], [UserID_Edit], [Date_Edit]) VALUES (1, 'Egyptian Pound', 'EGP', 'E.L', 1, 1, '2023-02-08 13:05:00', NULL, NULL);

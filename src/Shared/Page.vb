@@ -24,6 +24,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
     Public selwrk As String
     Public alwrk As ArrayList
     Public odwrk As Specialized.OrderedDictionary
+    Public RecKey As Object ' key of the delete page's loop (Companydelete.aspx)
 
     ' Request-scoped state, read by the page and its page object alike
     Private Shared Function RequestItem(ByVal name As String) As Object
