@@ -1,6 +1,6 @@
 Imports System.Web
 
-Partial Class CityDictionaryedit
+Partial Public Class CityDictionaryedit
     Inherits AspNetMaker9_Travel_System_Centralized
     ''' <summary>
     ''' Created in Page_Load and disposed in Page_Unload; it carries all the edit work for one

@@ -62,13 +62,33 @@ function ew_Click(e, row) {
 var _width_multiplier = 16;
 var _height_multiplier = 60;
 
-// Rich-text editors of the page: created when the page has loaded
+// Rich-text editors of the page: created when the page has loaded (CKEditor, loaded then)
 var ew_DHTMLEditors = [];
 function ew_DHTMLEditor(name, create) {
 	this.name = name;
 	this.active = false;
 	this.create = create;
 }
+window.addEventListener("load", function() {
+	if (!ew_DHTMLEditors.length) return;
+	var script = document.createElement("script");
+	script.src = "ckeditor/ckeditor.js";
+	script.onload = function() {
+		CKEDITOR.config.versionCheck = false; // no look-up of newer versions on the net
+		for (var i = 0; i < ew_DHTMLEditors.length; i++)
+			if (!ew_DHTMLEditors[i].active) ew_DHTMLEditors[i].create();
+	};
+	document.head.appendChild(script);
+});
+
+// The editors leave their text areas alone (autoUpdateElement: false): copy their content into
+// them when a form is sent, before the form's own checks run
+document.addEventListener("submit", function() {
+	for (var i = 0; i < ew_DHTMLEditors.length; i++) {
+		var editor = window.CKEDITOR && CKEDITOR.instances[ew_DHTMLEditors[i].name];
+		if (editor) editor.updateElement();
+	}
+}, true);
 
 // A text area shown read-only at the size of its editor
 function ew_ReadOnlyTextArea(id, width, height) {

@@ -34,6 +34,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public FldExpression As String
         Public FldDataType As Integer
         Public FldCaption As String
+        Public FldTitle As String = "" ' tooltip of the field's input
         Public FldErrMsg As String = ""
         Public FldIsDetailKey As Boolean = False
         Public Visible As Boolean = True
@@ -41,8 +42,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public Sortable As Boolean = True
         Public CurrentValue As Object
         Public OldValue As Object
-        Public FormValue As Object
-        Public QueryStringValue As Object
         Public ViewValue As Object
         Public EditValue As Object
         Public HrefValue As String = ""
@@ -59,7 +58,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public EditAttrs As New cAttributes
         Public ViewAttrs As New cAttributes
         Public LinkAttrs As New cAttributes
-        Private m_DbValue As Object
+        Private m_DbValue, m_FormValue, m_QueryStringValue As Object
 
         Public Sub New(ByVal tblvar As String, ByVal fldname As String, Optional ByVal fldexpression As String = Nothing)
             Me.TblVar = tblvar
@@ -75,6 +74,28 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             End Get
             Set(ByVal v As Object)
                 m_DbValue = v
+                CurrentValue = v
+            End Set
+        End Property
+
+        ' Posted value; it is the current value too
+        Public Property FormValue() As Object
+            Get
+                Return m_FormValue
+            End Get
+            Set(ByVal v As Object)
+                m_FormValue = v
+                CurrentValue = v
+            End Set
+        End Property
+
+        ' Value from the query string; it is the current value too
+        Public Property QueryStringValue() As Object
+            Get
+                Return m_QueryStringValue
+            End Get
+            Set(ByVal v As Object)
+                m_QueryStringValue = v
                 CurrentValue = v
             End Set
         End Property

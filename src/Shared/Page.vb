@@ -140,6 +140,16 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public m_TableName As String
         Public m_Table As cTable
 
+        ' The request's phrases
+        Public Property Language() As cLanguage
+            Get
+                Return AspNetMaker9_Travel_System_Centralized.Language
+            End Get
+            Set(ByVal v As cLanguage)
+                AspNetMaker9_Travel_System_Centralized.Language = v
+            End Set
+        End Property
+
         Public ReadOnly Property ParentPage() As AspNetMaker9_Travel_System_Centralized
             Get
                 Return m_ParentPage

@@ -31,6 +31,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public TableCustomInnerHtml As String = ""
         Public CurrentOrder As String = ""
         Public CurrentOrderType As String = ""
+        Public CancelMessage As String = "" ' why a Row_ event cancelled the change
 
         Public Sub New(ByVal tablevar As String, ByVal tablename As String, ByVal keyfields() As String)
             Me.TableVar = tablevar
@@ -210,7 +211,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             If sets.Count = 0 Then Return 0
             Dim sFilter As String = KeyFilter
             For Each name As String In KeyFields
-                params("Key_" & name) = Params(name)
+                params("Key_" & name) = Me.Params(name) ' the field: the local params hides it
                 sFilter = sFilter.Replace("@" & name, "@Key_" & name)
             Next
             Return Conn.Execute("UPDATE [dbo].[" & TableName & "] SET " & String.Join(", ", sets) & " WHERE " & sFilter, params)
@@ -237,6 +238,13 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             RowAttrs.Clear()
             For Each fld As cField In Fields.Values
                 fld.Clear()
+            Next
+        End Sub
+
+        ' Tooltips of the inputs of an add, edit or search row: the fields' titles
+        Public Sub SetupFieldTitles()
+            For Each fld As cField In Fields.Values
+                If ew_NotEmpty(fld.FldTitle) Then fld.EditAttrs("title") = fld.FldTitle
             Next
         End Sub
 
