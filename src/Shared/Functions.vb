@@ -91,6 +91,11 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Return s = "1" OrElse ew_SameText(s, "true") OrElse ew_SameText(s, "y") OrElse ew_SameText(s, "yes")
     End Function
 
+    ' Whether a value is an integer; an empty one passes, as in the browser's check
+    Public Shared Function ew_CheckInteger(ByVal value As String) As Boolean
+        Return value = "" OrElse Text.RegularExpressions.Regex.IsMatch(value, "^[+-]?[0-9]+$")
+    End Function
+
     ' Append a message, separated by a line break
     Public Shared Sub ew_AddMessage(ByRef msg As String, ByVal msgtoadd As String)
         If ew_NotEmpty(msgtoadd) Then

@@ -1,8 +1,7 @@
-<%@ Page ClassName="AgentsDictionaryedit" Language="VB" MasterPageFile="masterpage.master" AutoEventWireup="true" CodeFile="AgentsDictionaryedit.aspx.vb" Inherits="AgentsDictionaryedit" CodePage="65001" %>
+<%@ Page Language="VB" MasterPageFile="masterpage.master" AutoEventWireup="true" CodeBehind="AgentsDictionaryedit.aspx.vb" Inherits="ASP.AgentsDictionaryedit" CodePage="65001" %>
 <asp:Content ID="Content" runat="server" ContentPlaceHolderID="Content">
 <script type="text/javascript">
 
-<!--
 var AgentsDictionary_edit = new ew_Page("AgentsDictionary_edit");
 
 // extend page with ValidateForm function
