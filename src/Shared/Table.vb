@@ -223,7 +223,7 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             If sets.Count = 0 Then Return 0
             Dim sFilter As String = KeyFilter
             For Each name As String In KeyFields
-                params("Key_" & name) = Params(name)
+                params("Key_" & name) = Me.Params(name) ' the field: the local params hides it
                 sFilter = sFilter.Replace("@" & name, "@Key_" & name)
             Next
             Return Conn.Execute("UPDATE [dbo].[" & TableName & "] SET " & String.Join(", ", sets) & " WHERE " & sFilter, params)
