@@ -32,7 +32,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public TblVar As String
         Public FldName As String
         Public FldExpression As String
-        Public FldDataType As Integer
         Public FldCaption As String
         Public FldTitle As String = "" ' tool tip of the field's input
         Public FldErrMsg As String = ""

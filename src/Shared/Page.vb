@@ -168,11 +168,5 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
                 Return m_PageObjName
             End Get
         End Property
-
-        Public ReadOnly Property PageID() As String
-            Get
-                Return m_PageID
-            End Get
-        End Property
     End Class
 End Class

@@ -30,12 +30,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return Convert.ToString(ew_Session(SESSION_STATUS)) = "login"
         End Function
 
-        Public ReadOnly Property CurrentUserName() As String
-            Get
-                Return Convert.ToString(ew_Session(SESSION_USER_NAME))
-            End Get
-        End Property
-
         Public ReadOnly Property CurrentUserLevelID() As Integer
             Get
                 Return ew_ConvertToInt(ew_Session(SESSION_USER_LEVEL_ID))
@@ -71,7 +65,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public Function AutoLogin() As Boolean
             Dim cookie As HttpCookie = HttpContext.Current.Request.Cookies(COOKIE_NAME)
             If cookie Is Nothing OrElse cookie("AutoLogin") <> "autologin" Then Return False
-            If Conn Is Nothing Then Conn = New cConnection()
             Return ValidateUser(cookie("Username"), cookie("Password"), True)
         End Function
 
@@ -84,10 +77,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
                 Return Convert.ToString(ew_Session(SESSION_LAST_URL))
             End Get
         End Property
-
-        Public Sub Logout()
-            HttpContext.Current.Session.Clear()
-        End Sub
 
         ' Permissions of the user's level on a table
         Public Sub LoadCurrentUserLevel(ByVal table As String)

@@ -47,10 +47,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return fld
         End Function
 
-        Public Function Field(ByVal name As String) As cField
-            Return Fields(name)
-        End Function
-
         ' Session values of the table
         Protected Property SessionValue(ByVal name As String) As Object
             Get
