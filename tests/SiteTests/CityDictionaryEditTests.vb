@@ -1,18 +1,4 @@
-Imports Microsoft.Data.SqlClient
-
 Public Class CityDictionaryEditTests
-    ' A row of the site's database (the SQL Server stand-in on DB_PORT), by column name
-    Private Shared Function DbRow(sql As String) As Dictionary(Of String, Object)
-        Dim port = If(Environment.GetEnvironmentVariable("DB_PORT"), "24330")
-        Using cn As New SqlConnection("Data Source=127.0.0.1," & port & ";User ID=travel;Password=travel;Encrypt=False"), cmd As New SqlCommand(sql, cn)
-            cn.Open()
-            Using r = cmd.ExecuteReader()
-                Assert.True(r.Read())
-                Return Enumerable.Range(0, r.FieldCount).ToDictionary(Function(i) r.GetName(i), Function(i) r(i))
-            End Using
-        End Using
-    End Function
-
     ' The edit form as the page posts it (with an editor ID that the server must not take)
     Private Shared Function Edit(id As String, name As String) As Dictionary(Of String, String)
         Return New Dictionary(Of String, String) From {{"a_edit", "U"}, {"x_DictionaryID", id}, {"x_CityID", "3"}, {"x_LanguageID", "1"},
@@ -25,7 +11,7 @@ Public Class CityDictionaryEditTests
         Assert.Contains(">Marrakech</textarea>", b.Get("CityDictionaryedit.aspx?DictionaryID=4").Body)
         Dim r = b.Post("CityDictionaryedit.aspx", Edit("4", "Marrakesh"))
         Assert.Equal("CityDictionarylist.aspx", r.RedirectPage)
-        Dim row = DbRow("SELECT * FROM [dbo].[CityDictionary] WHERE [DictionaryID] = 4")
+        Dim row = Database.Row("SELECT * FROM [dbo].[CityDictionary] WHERE [DictionaryID] = 4")
         Assert.Equal("Marrakesh|Red city|<p>New <b>text</b></p>|1", String.Join("|", row("Name"), row("Summary"), row("Details"), row("LanguageID")))
         ' The editor is the signed-in user (not the posted one), now; the creation stamp stays
         Assert.Equal(1, CInt(row("UserID_Edit")))
@@ -50,6 +36,6 @@ Public Class CityDictionaryEditTests
         Dim b = Browser.SignedIn("viewer", "viewer")
         Assert.Equal("CityDictionarylist.aspx", b.Get("CityDictionaryedit.aspx?DictionaryID=1").RedirectPage)
         Assert.Equal("CityDictionarylist.aspx", b.Post("CityDictionaryedit.aspx", Edit("1", "Hacked")).RedirectPage)
-        Assert.Equal("Dubai", CStr(DbRow("SELECT [Name] FROM [dbo].[CityDictionary] WHERE [DictionaryID] = 1")("Name")))
+        Assert.Equal("Dubai", CStr(Database.Row("SELECT [Name] FROM [dbo].[CityDictionary] WHERE [DictionaryID] = 1")("Name")))
     End Sub
 End Class

@@ -1,6 +1,7 @@
 Imports System.Net
 Imports System.Net.Http
 Imports System.Text.RegularExpressions
+Imports Microsoft.Data.SqlClient
 
 ' A browser of the running site (its address in SITE_URL): it keeps cookies and does not follow
 ' redirects by itself, so that a test can see where a page sends it.
@@ -69,3 +70,18 @@ Public Class Response
         Return Regex.Matches(Body, pattern).Select(Function(m) WebUtility.HtmlDecode(m.Groups(1).Value)).ToList()
     End Function
 End Class
+
+' The site's database (the SQL Server stand-in on DB_PORT), for what the pages do not show
+Public Module Database
+    ' The first row of a query, by column name
+    Public Function Row(sql As String) As Dictionary(Of String, Object)
+        Dim port = If(Environment.GetEnvironmentVariable("DB_PORT"), "24330")
+        Using cn As New SqlConnection("Data Source=127.0.0.1," & port & ";User ID=travel;Password=travel;Encrypt=False"), cmd As New SqlCommand(sql, cn)
+            cn.Open()
+            Using r = cmd.ExecuteReader()
+                Assert.True(r.Read())
+                Return Enumerable.Range(0, r.FieldCount).ToDictionary(Function(i) r.GetName(i), Function(i) r(i))
+            End Using
+        End Using
+    End Function
+End Module
