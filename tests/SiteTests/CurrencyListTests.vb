@@ -1,10 +1,7 @@
-Imports System.Text.RegularExpressions
-
 Public Class CurrencyListTests
     ' ISO names of the rows shown, in order
     Private Shared Function IsoNames(r As Response) As List(Of String)
-        Return Regex.Matches(r.Body, "<tr[^>]*onmouseover.*?</tr>", RegexOptions.Singleline).
-            Select(Function(row) Regex.Matches(row.Value, "<div>(.*?)</div>")(1).Groups(1).Value).ToList()
+        Return r.GridRows().Select(Function(cells) cells(1)).ToList()
     End Function
 
     <Fact>
@@ -30,14 +27,14 @@ Public Class CurrencyListTests
         Assert.Equal(45, unsorted.Count)
         Dim r = b.Get("Currencylist.aspx")
         ' The header sorts ascending first
-        Dim sortUrl = r.All("ew_Sort\(event,'([^']*ISO_Name[^']*)'")(0)
+        Dim sortUrl = r.SortUrl("ISO_Name")
         Assert.EndsWith("ordertype=ASC", sortUrl)
         r = b.Get(sortUrl)
         Dim ascending = IsoNames(r)
         Assert.Equal(unsorted.OrderBy(Function(s) s, StringComparer.Ordinal).ToList(), ascending)
         Assert.Contains("sortup.gif", r.Body)
         ' ... then descending
-        sortUrl = r.All("ew_Sort\(event,'([^']*ISO_Name[^']*)'")(0)
+        sortUrl = r.SortUrl("ISO_Name")
         Assert.EndsWith("ordertype=DESC", sortUrl)
         Dim descending = IsoNames(b.Get(sortUrl))
         Assert.Equal(Enumerable.Reverse(ascending).ToList(), descending)

@@ -1,10 +1,7 @@
-Imports System.Text.RegularExpressions
-
 Public Class CusViewUsersListTests
     ' Cells of the rows shown (FullName|JobTitle|Mobile|Username), in order
     Private Shared Function Rows(r As Response) As List(Of String)
-        Return Regex.Matches(r.Body, "<tr[^>]*onmouseover.*?</tr>", RegexOptions.Singleline).
-            Select(Function(row) String.Join("|", Regex.Matches(row.Value, "<div>(.*?)</div>").Select(Function(m) m.Groups(1).Value))).ToList()
+        Return r.GridRows().Select(Function(cells) String.Join("|", cells)).ToList()
     End Function
 
     Private Shared Function FullNames(r As Response) As List(Of String)
@@ -29,10 +26,10 @@ Public Class CusViewUsersListTests
     Public Sub SortsByFullNameBothWays()
         Dim b = Browser.SignedIn()
         Dim r = b.Get("Cus_View_Userslist.aspx?cmd=resetsort")
-        r = b.Get(r.All("ew_Sort\(event,'([^']*FullName[^']*)'")(0))
+        r = b.Get(r.SortUrl("FullName"))
         Assert.Equal({"Omar Khalil", "Sara Haddad", "Site Administrator", "View Only"}, FullNames(r))
         Assert.Contains("sortup.gif", r.Body)
-        r = b.Get(r.All("ew_Sort\(event,'([^']*FullName[^']*)'")(0))
+        r = b.Get(r.SortUrl("FullName"))
         Assert.Equal({"View Only", "Site Administrator", "Sara Haddad", "Omar Khalil"}, FullNames(r))
         Assert.Contains("sortdown.gif", r.Body)
     End Sub

@@ -1,15 +1,9 @@
 Imports System.Globalization
-Imports System.Text.RegularExpressions
 
 Public Class LogUsersListTests
-    ' Cells of the rows shown (Id|DateTime|Script|User|Action|Table|Field), in order
-    Private Shared Function Rows(r As Response) As List(Of String())
-        Return Regex.Matches(r.Body, "<tr[^>]*onmouseover.*?</tr>", RegexOptions.Singleline).
-            Select(Function(row) Regex.Matches(row.Value, "<div>(.*?)</div>").Select(Function(m) m.Groups(1).Value).ToArray()).ToList()
-    End Function
-
+    ' The rows' cells are Id|DateTime|Script|User|Action|Table|Field
     Private Shared Function Ids(r As Response) As List(Of Integer)
-        Return Rows(r).Select(Function(row) CInt(row(0))).ToList()
+        Return r.GridRows().Select(Function(row) CInt(row(0))).ToList()
     End Function
 
     <Fact>
@@ -18,8 +12,8 @@ Public Class LogUsersListTests
         Dim r = b.Get("LogUserslist.aspx?cmd=resetsort")
         Assert.Contains("Record&nbsp;1&nbsp;to&nbsp;20&nbsp;of&nbsp;45", r.Body)
         Assert.Equal(Enumerable.Range(1, 20), Ids(r))
-        Assert.Equal({"1", "22/02/2024 15:49:17", "/Admin/Currencyedit.aspx", "admin", "U", "Currency", "Symbol"}, Rows(r)(0))
-        Assert.Equal({"login", "&nbsp;", "&nbsp;"}, Rows(r)(7).Skip(4))
+        Assert.Equal({"1", "22/02/2024 15:49:17", "/Admin/Currencyedit.aspx", "admin", "U", "Currency", "Symbol"}, r.GridRows()(0))
+        Assert.Equal({"login", "&nbsp;", "&nbsp;"}, r.GridRows()(7).Skip(4))
         Assert.Contains(">Add</a>", r.Body)
         ' The validation line runs in the script that declares the page object
         Assert.Matches("<script[^>]*>\s*<!--\s*var LogUsers_list = new ew_Page\(""LogUsers_list""\);[^<]*LogUsers_list\.ValidateRequired = true;", r.Body)
@@ -48,13 +42,13 @@ Public Class LogUsersListTests
     Public Sub SortsByDateTimeBothWays()
         Dim b = Browser.SignedIn()
         Dim r = b.Get("LogUserslist.aspx?cmd=resetsort&RecPerPage=all")
-        r = b.Get(r.All("ew_Sort\(event,'([^']*DateTime[^']*)'")(0))
-        Dim dates = Rows(r).Select(Function(row) DateTime.ParseExact(row(1), "dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture)).ToList()
+        r = b.Get(r.SortUrl("DateTime"))
+        Dim dates = r.GridRows().Select(Function(row) DateTime.ParseExact(row(1), "dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture)).ToList()
         Assert.Equal(45, dates.Count)
         Assert.Equal(dates.OrderBy(Function(d) d), dates)
         Assert.Equal(3, Ids(r)(0))
         Dim ascending = Ids(r)
-        r = b.Get(r.All("ew_Sort\(event,'([^']*DateTime[^']*)'")(0))
+        r = b.Get(r.SortUrl("DateTime"))
         Assert.Equal(Enumerable.Reverse(ascending), Ids(r))
         Assert.Contains("sortdown.gif", r.Body)
     End Sub

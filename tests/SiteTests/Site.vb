@@ -65,6 +65,17 @@ Public Class Response
         End Get
     End Property
 
+    ' Cells (the texts of their divs) of each data row of a list page's grid, in order
+    Public Function GridRows() As List(Of String())
+        Return Regex.Matches(Body, "<tr[^>]*onmouseover.*?</tr>", RegexOptions.Singleline).
+            Select(Function(row) Regex.Matches(row.Value, "<div>(.*?)</div>").Select(Function(m) m.Groups(1).Value).ToArray()).ToList()
+    End Function
+
+    ' The URL that a column header of a list page sorts by
+    Public Function SortUrl(field As String) As String
+        Return All("ew_Sort\(event,'([^']*order=" & field & "&amp;[^']*)'")(0)
+    End Function
+
     ' All matches of a pattern's first group, in order
     Public Function All(pattern As String) As List(Of String)
         Return Regex.Matches(Body, pattern).Select(Function(m) WebUtility.HtmlDecode(m.Groups(1).Value)).ToList()
