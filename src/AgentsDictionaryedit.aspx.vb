@@ -236,7 +236,8 @@ Public Class AgentsDictionaryedit
                     fld.DbValue = row(fld.FldName)
                 Next
                 Return True
-            Catch ' May be sql error
+            Catch ex As Exception ' May be sql error
+                FailureMessage = ex.Message
                 Return False
             Finally
                 Conn.CloseTempDataReader()

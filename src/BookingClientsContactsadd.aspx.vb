@@ -552,8 +552,8 @@ Partial Public Class BookingClientsContactsadd
         ' Load row based on key values
         '
         Function LoadRow() As Boolean
-            ' Returns False both when no row matches and when the query throws, so callers cannot
-            ' tell the two apart.
+            ' Returns False both when no row matches and when the query throws; an error also
+            ' leaves its message in FailureMessage.
             Dim rs As System.Data.SqlClient.SqlDataReader = Nothing
             Dim sSql As String
             ' Row_Selecting may change the key filter before it becomes CurrentFilter and part of
@@ -573,7 +573,8 @@ Partial Public Class BookingClientsContactsadd
                 End If
                 LoadRowValues(rs)
                 Return True
-            Catch
+            Catch ex As Exception
+                FailureMessage = ex.Message
                 Return False
             Finally
                 ' The temporary reader is closed on every path, including the early returns.
@@ -1022,7 +1023,7 @@ Partial Public Class BookingClientsContactsadd
                 RsNew("CreateDate") = BookingClientsContacts.CreateDate.DbValue
 
                 ' IsActive
-                BookingClientsContacts.IsActive.SetDbValue(RsNew, If(BookingClientsContacts.IsActive.CurrentValue <> "" AndAlso Not IsDBNull(BookingClientsContacts.IsActive.CurrentValue), True, False), False, False)
+                BookingClientsContacts.IsActive.SetDbValue(RsNew, If(ew_ConvertToBool(BookingClientsContacts.IsActive.CurrentValue), True, False), False, False)
             Catch ex As Exception
                 ' An error while building the row stops the add before Row_Inserting runs.
                 FailureMessage = ex.Message

@@ -480,14 +480,15 @@ Partial Public Class CityDictionaryedit
             Dim sSql As String = CityDictionary.SQL
             Try
                 rs = Conn.GetTempDataReader(sSql)
-                ' A missing row and any error both return False. In display mode Page_Main reports
-                ' either case as NoRecord.
+                ' A missing row and any error both return False, an error with its message in
+                ' FailureMessage. In display mode Page_Main reports either case as NoRecord.
                 If Not rs.Read Then
                     Return False
                 End If
                 LoadRowValues(rs) ' Load row values
                 Return True
-            Catch              ' May be sql error
+            Catch ex As Exception ' May be sql error
+                FailureMessage = ex.Message
                 Return False
             Finally
                 ' This runs on every path, including the early returns, so the temporary reader is
@@ -807,7 +808,7 @@ Partial Public Class CityDictionaryedit
                 rs = Conn.GetDataReader(sSql)
             Catch ex As Exception
                 FailureMessage = ex.Message
-                rs.Close()
+                If rs IsNot Nothing Then rs.Close()
                 Return False
             End Try
             If Not rs.Read Then

@@ -680,11 +680,12 @@ Public Class Currencylist
                 LoadRowValues(RsRow)
                 Return True ' Load Success
             Catch e As Exception
+                FailureMessage = e.Message
                 Return False
             Finally
                 ' The Finally block runs on every Return above and after a caught error, so the
-                ' temporary reader is always closed. Any exception shows up only as a False
-                ' result.
+                ' temporary reader is always closed. An exception returns False with its message
+                ' in FailureMessage.
                 Conn.CloseTempDataReader()
             End Try
         End Function
@@ -736,6 +737,7 @@ Public Class Currencylist
                         Return True
                     End If
                 End If
+                bValidKey = False ' No matching row
             Else
                 OldRecordset = Nothing
             End If

@@ -29,6 +29,15 @@ Public Class BookingClientsContactsaddTests
     End Sub
 
     <Fact>
+    Public Sub TheInactiveChoiceIsStoredInactive()
+        Dim r = Browser.SignedIn().Post("BookingClientsContactsadd.aspx", New Dictionary(Of String, String) From {
+            {"a_add", "A"}, {"x_BookingClientID", "1"}, {"x_BookingID", "1"}, {"x_ApplicationID", "1"}, {"x_CompanyID", "1"},
+            {"x_ClientName", "Idle Client"}, {"x_ClientPhone", "555"}, {"x_IsActive", "0"}})
+        Assert.Equal("BookingClientsContactslist.aspx", r.RedirectPage)
+        Assert.False(CBool(Database.Row("SELECT [IsActive] FROM [dbo].[BookingClientsContacts] WHERE [ClientName] = 'Idle Client'")("IsActive")))
+    End Sub
+
+    <Fact>
     Public Sub MissingRequiredFieldsAreAllListedAndTheTypedValuesKept()
         Dim r = Browser.SignedIn().Post("BookingClientsContactsadd.aspx", New Dictionary(Of String, String) From {
             {"a_add", "A"}, {"x_BookingID", "2"}, {"x_ClientName", "Typed Name"}, {"x_IsActive", "1"}})
