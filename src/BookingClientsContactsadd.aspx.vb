@@ -613,8 +613,8 @@ Partial Public Class BookingClientsContactsadd
         ' Load old record
         '
         Function LoadOldRecord() As Boolean
-            ' Returns False only when no key is in session. OldRecordset is left open for
-            ' Page_Main to read through GetRow.
+            ' Returns False when no key is in session or no row matches it. A found row's
+            ' OldRecordset is left open for Page_Main to read through GetRow.
             Dim bLoadOldRecord As Boolean = True
 
             ' Load key values from Session
@@ -635,6 +635,8 @@ Partial Public Class BookingClientsContactsadd
                         Return True
                     End If
                 End If
+                bLoadOldRecord = False ' No matching row: a plain add
+                OldRecordset = Nothing
             Else
                 ' Clearing OldRecordset means a plain add has no old recordset.
                 OldRecordset = Nothing

@@ -52,6 +52,10 @@ Public Class BookingClientsContactsaddTests
     Public Sub UnknownCopyOrNoAddRightGoesToTheList()
         Dim b = Browser.SignedIn()
         Assert.Equal("BookingClientsContactslist.aspx", b.Get("BookingClientsContactsadd.aspx?BookingClientsContactID=999").RedirectPage)
+        ' The unknown key stays in session: an add posted after it is a plain add
+        Assert.Equal("BookingClientsContactslist.aspx", b.Post("BookingClientsContactsadd.aspx", New Dictionary(Of String, String) From {
+            {"a_add", "A"}, {"x_BookingClientID", "1"}, {"x_BookingID", "1"}, {"x_ApplicationID", "1"}, {"x_CompanyID", "1"},
+            {"x_ClientName", "After Unknown Copy"}, {"x_ClientPhone", "555"}, {"x_IsActive", "1"}}).RedirectPage)
         Assert.Contains("No records found", b.Get("BookingClientsContactsadd.aspx").Text)
         Dim viewer = Browser.SignedIn("viewer", "viewer")
         Assert.Equal("BookingClientsContactslist.aspx", viewer.Get("BookingClientsContactsadd.aspx").RedirectPage)
