@@ -6,6 +6,13 @@ Public Class BookingClientsContactsaddTests
         Return Regex.Match(r.Body, "name=""x_" & name & """(?:(?!</select>).)*?<option value=""([^""]*)"" selected", RegexOptions.Singleline).Groups(1).Value
     End Function
 
+    ' A complete add form for a contact of booking 1
+    Private Shared Function Contact(name As String, isActive As String) As Dictionary(Of String, String)
+        Return New Dictionary(Of String, String) From {
+            {"a_add", "A"}, {"x_BookingClientID", "1"}, {"x_BookingID", "1"}, {"x_ApplicationID", "1"}, {"x_CompanyID", "1"},
+            {"x_ClientName", name}, {"x_ClientPhone", "555"}, {"x_IsActive", isActive}}
+    End Function
+
     <Fact>
     Public Sub AddsARecordThatReadsBackThroughTheCopyUrl()
         Dim b = Browser.SignedIn()
@@ -30,9 +37,7 @@ Public Class BookingClientsContactsaddTests
 
     <Fact>
     Public Sub TheInactiveChoiceIsStoredInactive()
-        Dim r = Browser.SignedIn().Post("BookingClientsContactsadd.aspx", New Dictionary(Of String, String) From {
-            {"a_add", "A"}, {"x_BookingClientID", "1"}, {"x_BookingID", "1"}, {"x_ApplicationID", "1"}, {"x_CompanyID", "1"},
-            {"x_ClientName", "Idle Client"}, {"x_ClientPhone", "555"}, {"x_IsActive", "0"}})
+        Dim r = Browser.SignedIn().Post("BookingClientsContactsadd.aspx", Contact("Idle Client", "0"))
         Assert.Equal("BookingClientsContactslist.aspx", r.RedirectPage)
         Assert.False(CBool(Database.Row("SELECT [IsActive] FROM [dbo].[BookingClientsContacts] WHERE [ClientName] = 'Idle Client'")("IsActive")))
     End Sub
@@ -53,9 +58,7 @@ Public Class BookingClientsContactsaddTests
         Dim b = Browser.SignedIn()
         Assert.Equal("BookingClientsContactslist.aspx", b.Get("BookingClientsContactsadd.aspx?BookingClientsContactID=999").RedirectPage)
         ' The unknown key stays in session: an add posted after it is a plain add
-        Assert.Equal("BookingClientsContactslist.aspx", b.Post("BookingClientsContactsadd.aspx", New Dictionary(Of String, String) From {
-            {"a_add", "A"}, {"x_BookingClientID", "1"}, {"x_BookingID", "1"}, {"x_ApplicationID", "1"}, {"x_CompanyID", "1"},
-            {"x_ClientName", "After Unknown Copy"}, {"x_ClientPhone", "555"}, {"x_IsActive", "1"}}).RedirectPage)
+        Assert.Equal("BookingClientsContactslist.aspx", b.Post("BookingClientsContactsadd.aspx", Contact("After Unknown Copy", "1")).RedirectPage)
         Assert.Contains("No records found", b.Get("BookingClientsContactsadd.aspx").Text)
         Dim viewer = Browser.SignedIn("viewer", "viewer")
         Assert.Equal("BookingClientsContactslist.aspx", viewer.Get("BookingClientsContactsadd.aspx").RedirectPage)
