@@ -434,7 +434,7 @@ Partial Public Class BookingClientsContactsadd
             End Select
 
             ' Render row based on row type
-            BookingClientsContacts.RowType = 2 ' Render add type
+            BookingClientsContacts.RowType = EW_ROWTYPE_ADD ' Render add type
 
             ' Reset attributes for add row
             BookingClientsContacts.ResetAttrs()
@@ -656,7 +656,7 @@ Partial Public Class BookingClientsContactsadd
             '  View  Row
             '
 
-            If BookingClientsContacts.RowType = 1 Then ' View row
+            If BookingClientsContacts.RowType = EW_ROWTYPE_VIEW Then ' View row
 
                 ' BookingClientID
                 If ew_NotEmpty(BookingClientsContacts.BookingClientID.CurrentValue) Then
@@ -813,7 +813,7 @@ Partial Public Class BookingClientsContactsadd
                 '  Add Row
                 '
 
-            ElseIf BookingClientsContacts.RowType = 2 Then ' Add row
+            ElseIf BookingClientsContacts.RowType = EW_ROWTYPE_ADD Then ' Add row
 
                 ' BookingClientID
                 BookingClientsContacts.BookingClientID.EditCustomAttributes = ""
@@ -936,12 +936,12 @@ Partial Public Class BookingClientsContactsadd
                 ' IsActive
                 BookingClientsContacts.IsActive.HrefValue = ""
             End If
-            If BookingClientsContacts.RowType = 2 OrElse BookingClientsContacts.RowType = 3 OrElse BookingClientsContacts.RowType = 4 Then ' Add / Edit / Search row
+            If BookingClientsContacts.RowType = EW_ROWTYPE_ADD OrElse BookingClientsContacts.RowType = EW_ROWTYPE_EDIT OrElse BookingClientsContacts.RowType = EW_ROWTYPE_SEARCH Then ' Add / Edit / Search row
                 BookingClientsContacts.SetupFieldTitles()
             End If
 
             ' Call Row Rendered event
-            If BookingClientsContacts.RowType <> 6 Then
+            If BookingClientsContacts.RowType <> EW_ROWTYPE_AGGREGATEINIT Then
                 BookingClientsContacts.Row_Rendered()
             End If
         End Sub

@@ -758,7 +758,7 @@ Public Class Currencylist
             ' Call Row_Rendering event
             Currency.Row_Rendering()
 
-            If Currency.RowType = 1 Then ' View row
+            If Currency.RowType = EW_ROWTYPE_VIEW Then ' View row
 
                 ' name_unused
                 Currency.Name_Unused.ViewValue = Currency.Name_Unused.CurrentValue
@@ -863,7 +863,7 @@ Public Class Currencylist
             End If
 
             ' Call Row_Rendered event unless aggregate init row
-            If Currency.RowType <> 6 Then Currency.Row_Rendered()
+            If Currency.RowType <> EW_ROWTYPE_AGGREGATEINIT Then Currency.Row_Rendered()
         End Sub
 
 #Region "Export Options"

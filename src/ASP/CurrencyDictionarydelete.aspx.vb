@@ -133,7 +133,7 @@ Public Class CurrencyDictionarydelete
             ' Attributes are reset for every row so that cell or view attributes from the previous
             ' record do not carry over.
             CurrencyDictionary.ResetAttrs()
-            CurrencyDictionary.RowType = 1 ' render as view
+            CurrencyDictionary.RowType = EW_ROWTYPE_VIEW ' render as view
             CurrencyDictionary_delete.LoadRowValues(CurrencyDictionary_delete.Recordset)
             ' The writes below read the row and field state set up by these calls, so these calls
             ' must stay ahead of them and in this order.

@@ -361,7 +361,7 @@ Namespace ASP
                 End If
                 ' One render pass with a separate row type runs before any data row, and it runs
                 ' even when no row follows.
-                Currency.RowType = 6
+                Currency.RowType = EW_ROWTYPE_AGGREGATEINIT
                 Currency.ResetAttrs()
                 Currency_list.RenderRow()
                 ' RowCnt counts rows written on this page, starting at 1. RecCnt counts records
@@ -390,7 +390,7 @@ Namespace ASP
                             ' the Read above and come before RenderRow.
                             Currency_list.LoadRowValues(Currency_list.Recordset)
                         End If
-                        Currency.RowType = 1
+                        Currency.RowType = EW_ROWTYPE_VIEW
                         ' The handlers are added after ResetAttrs and before RenderRow.
                         ' RowAttributes is written afterwards, so both appear on the row.
                         AspNetMaker9_Travel_System_Centralized.ew_SetAttr(Currency.RowAttrs, New String(,) {{"onmouseover", "ew_MouseOver(event, this);"}, {"onmouseout", "ew_MouseOut(event, this);"}, {"onclick", "ew_Click(event, this);"}})

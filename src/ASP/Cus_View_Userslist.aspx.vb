@@ -356,7 +356,7 @@ Public Class Cus_View_Userslist
                 Cus_View_Users_list.StopRec = Cus_View_Users.GridAddRowCount
             End If
             ' Initialize aggregate
-            Cus_View_Users.RowType = 6
+            Cus_View_Users.RowType = EW_ROWTYPE_AGGREGATEINIT
             Cus_View_Users.ResetAttrs()
             ' RowCnt is set back to 0 after the aggregate render, so the first data row becomes
             ' row 1.
@@ -387,7 +387,7 @@ Public Class Cus_View_Userslist
                         Cus_View_Users_list.LoadRowValues(Cus_View_Users_list.Recordset) ' Load row values
                     End If
                     ' Render row
-                    Cus_View_Users.RowType = 1 ' Render view
+                    Cus_View_Users.RowType = EW_ROWTYPE_VIEW ' Render view
                     ' The mouse and click handlers are set after the reset and before RenderRow,
                     ' so RowAttributes includes them when the tr tag is written.
                     ew_SetAttr(Cus_View_Users.RowAttrs, New String(,) {{"onmouseover", "ew_MouseOver(event, this);"}, {"onmouseout", "ew_MouseOut(event, this);"}, {"onclick", "ew_Click(event, this);"}})

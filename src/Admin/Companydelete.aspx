@@ -59,7 +59,7 @@ While Company_delete.Recordset.Read
 
 	' Set row properties
 	Company.ResetAttrs()
-	Company.RowType = ew_RowType_VIEW
+	Company.RowType = EW_ROWTYPE_VIEW
 
 	' Get the field contents
 	Company_delete.LoadRowValues(Company_delete.Recordset)

@@ -213,7 +213,7 @@ ElseIf Not LogUsers.AllowAddDeleteRow AndAlso LogUsers_list.StopRec = 0 Then
 	LogUsers_list.StopRec = LogUsers.GridAddRowCount
 End If
 
-LogUsers.RowType = 6 ' Initialize Aggregate
+LogUsers.RowType = EW_ROWTYPE_AGGREGATEINIT ' Initialize Aggregate
 LogUsers.ResetAttrs()
 LogUsers_list.RenderRow()
 LogUsers_list.RowCnt = 0
@@ -234,7 +234,7 @@ Do While LogUsers_list.RecCnt < LogUsers_list.StopRec
 		Else
 			LogUsers_list.LoadRowValues(LogUsers_list.Recordset)	' Load row values
 		End If
-		LogUsers.RowType = 1 ' Render row
+		LogUsers.RowType = EW_ROWTYPE_VIEW ' Render row
 		ew_SetAttr(LogUsers.RowAttrs, New String(,) { _
 			{"onmouseover", "ew_MouseOver(event, this);"}, _
 			{"onmouseout", "ew_MouseOut(event, this);"}, _
