@@ -1025,7 +1025,7 @@ Partial Public Class BookingClientsContactsadd
                 RsNew("CreateDate") = BookingClientsContacts.CreateDate.DbValue
 
                 ' IsActive
-                BookingClientsContacts.IsActive.SetDbValue(RsNew, If(ew_ConvertToBool(BookingClientsContacts.IsActive.CurrentValue), True, False), False, False)
+                BookingClientsContacts.IsActive.SetDbValue(RsNew, ew_ConvertToBool(BookingClientsContacts.IsActive.CurrentValue), False, False)
             Catch ex As Exception
                 ' An error while building the row stops the add before Row_Inserting runs.
                 FailureMessage = ex.Message

@@ -213,7 +213,7 @@ Partial Public Class CityDictionaryedit
             ' Initialize
             MyBase.New()
 
-            ' Parent constuctor
+            ' Parent constructor
             m_ParentPage = APage
 
             ' Page ID
@@ -308,8 +308,7 @@ Partial Public Class CityDictionaryedit
             ParentPage.Page_Unloaded()
             ' Page_Redirecting may change or clear the URL. An empty URL disposes the objects
             ' without redirecting.
-            Dim sRedirectUrl = url
-            Page_Redirecting(sRedirectUrl)
+            Page_Redirecting(url)
 
             ' Close connection
             Conn.Dispose()
@@ -321,7 +320,7 @@ Partial Public Class CityDictionaryedit
             Users.Dispose()
 
             ' Go to URL if specified
-            If ew_NotEmpty(sRedirectUrl) Then
+            If ew_NotEmpty(url) Then
                 ' Output already written to the buffer is discarded, so the browser receives only
                 ' the redirect.
                 HttpContext.Current.Response.Clear()
@@ -329,7 +328,7 @@ Partial Public Class CityDictionaryedit
                 ' ThreadAbortException, so nothing after a Page_Terminate call with a non-empty
                 ' URL runs. The empty-key and no-record branches in Page_Main depend on this to
                 ' stop before rendering.
-                HttpContext.Current.Response.Redirect(sRedirectUrl)
+                HttpContext.Current.Response.Redirect(url)
             End If
         End Sub
 

@@ -505,8 +505,7 @@ Public Class Currencylist
                 ' record 1.
                 If ew_SameText(sCmd, "resetsort") Then
                     ' Set up default sort
-                    Dim sOrderBy As String = ""
-                    Currency.SessionOrderBy = sOrderBy
+                    Currency.SessionOrderBy = ""
                     Currency.Name_Unused.Sort = ""
                     Currency.ISO_Name.Sort = ""
                     Currency.Symbol.Sort = ""

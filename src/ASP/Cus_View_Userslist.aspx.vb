@@ -347,7 +347,7 @@ Public Class Cus_View_Userslist
                 ' The reader can only move forward, so the rows before StartRec are read and
                 ' thrown away. RecCnt counts each skipped row. If the reader runs out first,
                 ' RecCnt stays below StartRec - 1 and the loop below keeps counting from there.
-                Dim lDebugStartRec As Integer = Cus_View_Users_list.StartRec : For cnt As Integer = 1 To lDebugStartRec - 1
+                For cnt As Integer = 1 To Cus_View_Users_list.StartRec - 1
                     If Cus_View_Users_list.Recordset.Read() Then
                         Cus_View_Users_list.RecCnt += 1
                     End If
@@ -604,8 +604,8 @@ Public Class Cus_View_Userslist
         ' The name "Content" must match a ContentPlaceHolder ID in masterpage.master, or the
         ' content has nowhere to go.
         Me.AddContentTemplate("Content", New System.Web.UI.CompiledTemplateBuilder(AddressOf Me.__BuildControlContent))
-        Dim fb As System.Web.UI.IParserAccessor = DirectCast(__ctrl, System.Web.UI.IParserAccessor)
-        fb.AddParsedSubObject(New System.Web.UI.LiteralControl(Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10)))
+        Dim parser As System.Web.UI.IParserAccessor = __ctrl
+        parser.AddParsedSubObject(New System.Web.UI.LiteralControl(vbCrLf))
     End Sub
 
     <System.Diagnostics.DebuggerNonUserCode()>
