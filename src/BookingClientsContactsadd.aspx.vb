@@ -995,8 +995,6 @@ Partial Public Class BookingClientsContactsadd
             ' then reads back the new key. Returns False with FailureMessage set on any failure.
             Dim bAddRow As Boolean = False
             Dim RsNew As New System.Collections.Specialized.OrderedDictionary
-            Dim sFilter As String = ""
-            Dim rs As System.Data.SqlClient.SqlDataReader = Nothing
             Try
 
                 ' BookingClientID

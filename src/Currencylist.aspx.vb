@@ -285,7 +285,6 @@ Public Class Currencylist
         ' Initialize page object
         Public Sub Page_Init()
             ' Security
-            Dim sCharset As String
             Dim lGridAddRowCount As Integer
             Security = New cAdvancedSecurity(Me)
             ' Login is tried automatically once. If it still fails, the current URL is saved so
@@ -328,8 +327,6 @@ Public Class Currencylist
             End If
             gsExport = Currency.Export ' Get export parameter, used in header
             gsExportFile = Currency.TableVar ' Get export file, used in header
-
-            sCharset = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
 
             ' Get grid add count
             lGridAddRowCount = ew_ConvertToInt(ew_Get("gridaddcnt"))
@@ -393,8 +390,6 @@ Public Class Currencylist
             RecRange = 10
             RecCnt = 0
             Dim sFilter As String
-            Dim sFilterList As String = ""
-            Dim sSavedFilterList As String = ""
             sFilter = ""
             DbMasterFilter = ""
             DbDetailFilter = ""
